@@ -166,7 +166,7 @@ Public Class clsCL
         If LD.Length > 0 Then
             Trace.WriteLine(LD.Length & " LizDateien gefunden")
             ' Only LD(0) is read, so this sort decides which file is used.
-            Array.Sort(LD, New fisCreationTime())
+            Array.Sort(LD, New clsIO.FileInfoSortierer(clsIO.WasDenn.CreationTime))
             Try
                 Trace.WriteLine("Öffne: " & LD(0).FullName)
                 Dim mr As New BinaryReader(New FileStream(LD(0).FullName, FileMode.Open))

@@ -178,7 +178,7 @@ Public Class clsEmailHelper
         Try
             With ma
                 ' From and Sender are always the same address.
-                .From = New Net.Mail.MailAddress(Von)
+                .From = New System.Net.Mail.MailAddress(Von)
                 .Sender = New System.Net.Mail.MailAddress(Von)
                 .Subject = Betreff
                 .Body = Text
