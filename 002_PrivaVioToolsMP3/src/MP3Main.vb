@@ -179,13 +179,13 @@ Public NotInheritable Class MP3Main
                     If myTagHead.ExtendedHeader Then
                         CheckExtHeader()
                     End If
-                    ' Provisional start of the audio: 10 header bytes, plus the tag size from
-                    ' the header, plus any extended header size. HoleHeader below replaces it
-                    ' when it finds an MPEG header.
-                    mySoundStart = 10 + myTagHead.Size + myExtHeader.Size
-                    ' Skips a further Size bytes past the 6 bytes already read by
-                    ' CheckExtHeader.
-                    BR.BaseStream.Position += myExtHeader.Size
+                    ' Provisional start of the audio: 10 header bytes plus the tag size from
+                    ' the header, which includes any extended header. HoleHeader below
+                    ' replaces it when it finds an MPEG header.
+                    mySoundStart = 10 + myTagHead.Size
+                    ' The frames follow the extended header, whose size counts itself in 2.4
+                    ' and leaves out its 4 size bytes in 2.3.
+                    If myTagHead.ExtendedHeader Then BR.BaseStream.Position = 10 + myExtHeader.Size + CInt(IIf(myTagHead.Major = 3, 4, 0))
 
                     Dim aFrame As clsBasisV2Frame
 
@@ -662,8 +662,8 @@ Public NotInheritable Class MP3Main
                     ' padding.
                     ReDim data2(tagl - 1)
                     ' Header "ID3", version 3.0. The flags are taken from the tag header read
-                    ' by ReadSF.
-                    Dim d As Byte() = {&H49, &H44, &H33, 3, 0, myTagHead.Flags}
+                    ' by ReadSF, less the extended header flag, as none is written.
+                    Dim d As Byte() = {&H49, &H44, &H33, 3, 0, CByte(myTagHead.Flags And &HBF)}
                     Array.Copy(d, data2, 6)
 
                     ' The size field excludes the 10-byte header. Example: a 1024-byte tag

@@ -349,7 +349,7 @@ Public Class clsV3Frame
         Dim index As Integer
         If myEncryption <> 1 Then
             ' IndexOf returns -1 when no 00 follows, which yields an empty description.
-            index = Array.IndexOf(myDataBytes, Byte.MinValue, br.BaseStream.Position)
+            index = Array.IndexOf(myDataBytes, Byte.MinValue, CInt(br.BaseStream.Position))
         Else
             index = br.BaseStream.Position
             ' Stepping by 2 from the start keeps the scan on character boundaries. This way, a 00
