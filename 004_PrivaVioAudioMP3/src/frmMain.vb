@@ -893,6 +893,18 @@ Public Class frmMain
     Dim dragBoxFromMouseDown As Rectangle
     Dim indexOfItemUnderMouseToDrag As Integer
 
+    Protected Sub LBDateien_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Remembers the item under the mouse and a drag box around the point; MouseMove starts the
+        ' drag once the mouse leaves the box, MouseUp clears it.
+        indexOfItemUnderMouseToDrag = LBDateien.IndexFromPoint(e.X, e.Y)
+        If indexOfItemUnderMouseToDrag <> ListBox.NoMatches Then
+            Dim dragSize As Size = SystemInformation.DragSize
+            dragBoxFromMouseDown = New Rectangle(New Point(e.X - dragSize.Width \ 2, e.Y - dragSize.Height \ 2), dragSize)
+        Else
+            dragBoxFromMouseDown = Rectangle.Empty
+        End If
+    End Sub
+
     Protected Sub LBDateien_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LBDateien.MouseMove
 
         If (e.Button And Windows.Forms.MouseButtons.Left) = MouseButtons.Left Then

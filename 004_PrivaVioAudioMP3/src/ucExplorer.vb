@@ -114,8 +114,8 @@ Public Class ucExplorer
         Dim curPfad As String = Nothing
         Try
             ' Strips the root text and separator from FullPath, for example "My Computer\C:\"
-            ' becomes "C:\".
-            curPfad = nd.FullPath.Replace(nd.TreeView.Nodes(0).Text & "\", "")
+            ' becomes "C:\", and joins a root drive "/" to its folders: "/\home" becomes "/home".
+            curPfad = nd.FullPath.Replace(nd.TreeView.Nodes(0).Text & "\", "").Replace("/\", "/")
         Catch ex As Exception
 
         End Try

@@ -302,5 +302,28 @@ Namespace My.Resources
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
+        Friend ReadOnly Property strKExt() As String
+            Get
+                Return ResourceManager.GetString("strKExt", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property strTCol() As String
+            Get
+                Return ResourceManager.GetString("strTCol", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property strEM() As String
+            Get
+                Return ResourceManager.GetString("strEM", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property strRN() As String
+            Get
+                Return ResourceManager.GetString("strRN", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
