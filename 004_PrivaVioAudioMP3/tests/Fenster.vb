@@ -92,7 +92,8 @@ Public Class Dialoge
             ElseIf f.Modal Then
                 f.Tag = "behandelt"
                 Formulare.Add(f.Name)
-                If behandle Is Nothing Then f.DialogResult = DialogResult.Cancel Else behandle(f)
+                ' run after this tick, so that a message box the handler opens is answered too
+                If behandle Is Nothing Then f.DialogResult = DialogResult.Cancel Else f.BeginInvoke(behandle, f)
             End If
         Next
     End Sub
