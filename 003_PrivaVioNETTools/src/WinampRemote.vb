@@ -80,7 +80,9 @@ Public Class WinAmpRemote
     ''' <summary>
     ''' These are the ANSI entry points, and window handles are held as 32-bit Integer.
     ''' </summary>
-    Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    ''' <remarks>LPStr passes Nothing as a null pointer, also under Mono, whose default Declare string
+    ''' marshalling throws on Nothing.</remarks>
+    Declare Function FindWindow Lib "user32" Alias "FindWindowA" (<Global.System.Runtime.InteropServices.MarshalAs(Global.System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpClassName As String, <Global.System.Runtime.InteropServices.MarshalAs(Global.System.Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpWindowName As String) As Integer
     Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
     Public Shared Sub WinAMP_SetEQValue(ByVal EQ_Index As Integer, ByVal EQ_Value As Integer)

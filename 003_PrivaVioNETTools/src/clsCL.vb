@@ -78,6 +78,18 @@ Public Class clsCL
     ''' <summary>
     ''' Prüft in Endlosschleife, ob die Lizenz noch gültig ist
     ''' </summary>
+    ''' <summary>
+    ''' SNR is the installation's serial number that a licence must carry, StartPfad the folder
+    ''' with the .LIZ files and ExAss the assembly whose product name starts their names.
+    ''' </summary>
+    Public Sub New(ByVal SNR As Guid, ByVal StartPfad As String, ByVal ExAss As Assembly)
+        MySNR = SNR
+        MyStartPfad = StartPfad
+        MyExAss = ExAss
+        MyRSA = New clsRSA
+        resman = My.Resources.ResourceManager
+        ULDate = Date.MaxValue.Date
+    End Sub
     Private Sub Checker()
         ' Static, so the expiry message is shown at most once per instance.
         Static LagMsged As Boolean

@@ -24,9 +24,10 @@ Public Class clsINI_RW
     ByVal lpKeyName$, ByVal lpString$, ByVal lpFileName$) As Integer
 
     ' schreiben one whole section on one ini-file
+    ' The section goes as bytes: Mono's string marshalling ends a string at its first null.
     Private Declare Function WritePrivateProfileSection Lib "kernel32" _
     Alias "WritePrivateProfileSectionA" (ByVal lpAppName$, _
-    ByVal lpString$, ByVal lpFileName$) As Integer
+    ByVal lpString() As Byte, ByVal lpFileName$) As Integer
 
     ' get the section
     Private Declare Function GetPrivateProfileSection Lib "kernel32" _
@@ -217,7 +218,7 @@ Public Class clsINI_RW
             nKeyVals = MachSectionString(KeyVals)
             ' The API replaces every key in the section with the given list. Keys left out of
             ' KeyVals are removed from the file.
-            bRetlts = WritePrivateProfileSection(sSection, nKeyVals, sIniFile) <> 0
+            bRetlts = WritePrivateProfileSection(sSection, Encoding.Default.GetBytes(nKeyVals), sIniFile) <> 0
 
         Catch ex As Exception
 
