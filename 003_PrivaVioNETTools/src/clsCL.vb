@@ -76,9 +76,6 @@ Public Class clsCL
     End Sub
     Private kpr As PrivaVio.NET.Tools.LizenzDaten.KundenDatenRow
     ''' <summary>
-    ''' Prüft in Endlosschleife, ob die Lizenz noch gültig ist
-    ''' </summary>
-    ''' <summary>
     ''' SNR is the installation's serial number that a licence must carry, StartPfad the folder
     ''' with the .LIZ files and ExAss the assembly whose product name starts their names.
     ''' </summary>
@@ -90,6 +87,9 @@ Public Class clsCL
         resman = My.Resources.ResourceManager
         ULDate = Date.MaxValue.Date
     End Sub
+    ''' <summary>
+    ''' Prüft in Endlosschleife, ob die Lizenz noch gültig ist
+    ''' </summary>
     Private Sub Checker()
         ' Static, so the expiry message is shown at most once per instance.
         Static LagMsged As Boolean

@@ -198,6 +198,8 @@ Public Class clsEmailHelper
                 End If
                 Dim a As System.Net.Mail.Attachment
                 For Each a In Me.myAttachments
+                    ' A kept attachment was read to its end by the last send; Mono does not rewind it.
+                    If a.ContentStream.CanSeek Then a.ContentStream.Position = 0
                     .Attachments.Add(a)
                 Next
                 '---------------------------------------------

@@ -60,6 +60,9 @@ Public Class EmailTests
             Assert.DoesNotContain("bcc@privavio.test", m.Substring(m.IndexOf("X-RcptTo") + 50))
             Assert.Contains("filename=anhang.txt", m)
             Assert.Contains("filename=strom.txt", m)
+            Assert.True(mail.SendeMail({"an@privavio.test"}, "von@privavio.test", "Zweite", "Text"))
+            Dim zweite As String = server.Mails(2).Single(Function(x) x.Contains("Subject: Zweite"))
+            Assert.Contains(Convert.ToBase64String(File.ReadAllBytes(anhang)), zweite)
             Assert.Throws(Of ArgumentException)(Function() mail.SendeMail({"falsch"}, "von@privavio.test", "b", "t"))
         End Using
     End Sub

@@ -302,6 +302,11 @@ Public Class frmMain
             If lvit IsNot Nothing Then
                 aktProcess = New Process
                 aktProcess.StartInfo.FileName = CType(lvit.Tag, FileInfo).FullName
+                ' Under Mono shell execute does not reach the desktop's opener, so xdg-open gets the file.
+                If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                    aktProcess.StartInfo.Arguments = """" & aktProcess.StartInfo.FileName & """"
+                    aktProcess.StartInfo.FileName = "xdg-open"
+                End If
                 aktProcess.StartInfo.WindowStyle = ProcessWindowStyle.Minimized
                 aktProcess.Start()
 

@@ -55,6 +55,17 @@ Public Module Fenster
         Return o
     End Function
 
+    ''' <summary>Puts a fake xdg-open first in PATH; it appends its arguments to the returned log file.</summary>
+    Public Function XdgOpenLog() As String
+        Dim o As String = Path.Combine(Path.GetTempPath, "aftxdg_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(o)
+        Dim log As String = Path.Combine(o, "log")
+        File.WriteAllText(Path.Combine(o, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & log & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(o, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", o & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return log
+    End Function
+
     Public Sub InDenKorb(f As frmMain, ordner As String)
         f.LBDateien.DataSource = New DirectoryInfo(ordner).GetFiles("*.mp3").OrderBy(Function(x) x.Name).ToArray
         f.tsbAllInBasket.PerformClick()

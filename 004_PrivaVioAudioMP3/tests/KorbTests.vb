@@ -98,4 +98,19 @@ Public Class KorbTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DoubleClickHandsTheFileToTheOpener()
+        Dim o As String = Ordner()
+        Dim log As String = XdgOpenLog()
+        Using f As frmMain = Hauptfenster()
+            InDenKorb(f, o)
+            Dim r As Rectangle = f.lvAuswahl.Items(1).Bounds
+            Cursor.Position = f.lvAuswahl.PointToScreen(New Point(r.X + 5, r.Y + r.Height \ 2))
+            Pumpe(100)
+            Ereignis(f.lvAuswahl, "OnDoubleClick", EventArgs.Empty)
+            WarteBis(Function() File.Exists(log))
+            Assert.Equal(Path.Combine(o, "b.mp3"), File.ReadAllText(log).Trim)
+        End Using
+    End Sub
+
 End Class

@@ -175,7 +175,7 @@ Public Class TagTests
     Public Sub UnpaidWriteToAllSelectedShowsTheRegistrationHint()
         Dim o As String = Ordner()
         Dim vorher() As Byte = File.ReadAllBytes(Path.Combine(o, "b.mp3"))
-        Environment.SetEnvironmentVariable("BROWSER", "true")
+        Dim log As String = XdgOpenLog()
         Using f As frmMain = Geladen(o)
             Zeile(f, "TIT2").Aktion = 1
             Using d As New Dialoge(DialogResult.OK)
@@ -188,6 +188,10 @@ Public Class TagTests
                 Assert.Equal({"Write the tag to 3 selected file(s)?"}, d.Meldungen)
                 Assert.Equal({"frmRegHinweis"}, d.Formulare)
             End Using
+            WarteBis(Function() File.Exists(log))
+            Assert.Equal(Global.PrivaVio.Audio.MP3.My.MySettings.Default.ShareItKeyPage, File.ReadAllText(log).Trim)
+            Pumpe(100)
+            Assert.Contains(f, Application.OpenForms.Cast(Of Form))
         End Using
         Assert.Equal(vorher, File.ReadAllBytes(Path.Combine(o, "b.mp3")))
     End Sub
