@@ -605,16 +605,18 @@ Public NotInheritable Class MP3Main
         ' Without sound data nothing is written. The message box shows and the result is
         ' False.
         If MPEGInfo.SounddatenLänge > 0 Then
+            Dim binW As BinaryWriter = Nothing
             Try
                 ' Writing goes to a ".tmp" file first, because the sound bytes are read from
                 ' mySoundFile while writing. This also lets FNam be the source file itself.
-                Dim binW As New BinaryWriter(New FileStream(FNam & ".tmp", FileMode.Create))
+                binW = New BinaryWriter(New FileStream(FNam & ".tmp", FileMode.Create))
 
                 tmpBuf = GibV2TagBytes(WriteMode)
                 If Not (tmpBuf Is Nothing) Then
                     binW.Write(tmpBuf)
                 End If
 
+                Dim neuStart As Integer = CInt(binW.BaseStream.Position)
                 SchreibeSoundDaten(binW)
 
                 ' The V1 tag goes last because it is recognised only in the final 128 bytes of
@@ -629,10 +631,15 @@ Public NotInheritable Class MP3Main
                 ' reader has closed.
                 File.Copy((FNam & ".tmp"), FNam, True)
                 File.Delete(FNam & ".tmp")
+                ' The sound file now holds the audio behind the new tag, where the next write
+                ' reads it.
+                If FNam = mySoundFile Then mySoundStart = neuStart : mySoundEnd = neuStart + MPEGInfo.SounddatenLänge - 1
                 Return True
 
             Catch ex As Exception
-                ' Errors are shown in a message box, and False is returned.
+                ' Errors are shown in a message box, the temporary file is closed and deleted,
+                ' and False is returned.
+                If Not (binW Is Nothing) Then binW.Close() : File.Delete(FNam & ".tmp")
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
         Else
@@ -674,6 +681,8 @@ Public NotInheritable Class MP3Main
                 End If
             End If
         Catch ex As Exception
+            ' A half-built tag is not written: WriteSF shows the error and returns False.
+            Throw
         End Try
 
         Return data2
@@ -688,22 +697,24 @@ Public NotInheritable Class MP3Main
         ' same audio at the same offsets.
         Dim br As New BinaryReader(New FileStream(mySoundFile, FileMode.Open, FileAccess.Read))
 
-        br.BaseStream.Position = mySoundStart
-        Dim dat(2047) As Byte
-        Dim ldat As Integer
-        Dim gesLes As Integer = 0
+        Try
+            br.BaseStream.Position = mySoundStart
+            Dim dat(2047) As Byte
+            Dim ldat As Integer
+            Dim gesLes As Integer = 0
 
-        Do
-            ldat = br.Read(dat, 0, dat.Length)
-            gesLes += ldat
-            If gesLes > MPEGInfo.SounddatenLänge Then
-                bw.Write(dat, 0, ldat - (gesLes - MPEGInfo.SounddatenLänge))
-                Exit Do
-            End If
-            bw.Write(dat, 0, ldat)
-        Loop While ldat <> 0
-
-        br.Close()
+            Do
+                ldat = br.Read(dat, 0, dat.Length)
+                gesLes += ldat
+                If gesLes > MPEGInfo.SounddatenLänge Then
+                    bw.Write(dat, 0, ldat - (gesLes - MPEGInfo.SounddatenLänge))
+                    Exit Do
+                End If
+                bw.Write(dat, 0, ldat)
+            Loop While ldat <> 0
+        Finally
+            br.Close()
+        End Try
         Return True
     End Function
 

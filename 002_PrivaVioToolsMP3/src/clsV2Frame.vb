@@ -224,7 +224,7 @@ Public MustInherit Class clsBasisV2Frame
 
             ' In encoding 1, FF FE selects little-endian and FE FF big-endian, and the BOM is
             ' skipped. Without a BOM, little-endian is used. Fewer than 2 bytes decode as UTF-8.
-            ' Every other encoding decodes as UTF-7. Errors return "".
+            ' Encoding 3 decodes as UTF-8, every other encoding as ISO-8859-1. Errors return "".
             Select Case myEncryption
                 Case 1
                     If txtBytes.Length >= 2 Then
@@ -238,8 +238,10 @@ Public MustInherit Class clsBasisV2Frame
                     Else
                         GibValueString = Encoding.UTF8.GetString(txtBytes)
                     End If
+                Case 3
+                    GibValueString = Encoding.UTF8.GetString(txtBytes)
                 Case Else
-                    GibValueString = Encoding.UTF7.GetString(txtBytes)
+                    GibValueString = Encoding.GetEncoding(28591).GetString(txtBytes)
             End Select
         Catch ex As Exception
         End Try
@@ -460,11 +462,12 @@ Public Class clsV1Tag
                 bTitel = Encoding.UTF8.GetBytes(.Titel)
                 ' Offsets follow the layout: title 3, artist 33, album 63, year 93, comment 97,
                 ' genre 127.
-                Array.Copy(bTitel, 0, TAG, 3, .Titel.Length)
-                Array.Copy(Encoding.UTF8.GetBytes(.Artist), 0, TAG, 33, .Artist.Length)
-                Array.Copy(Encoding.UTF8.GetBytes(.Album), 0, TAG, 63, .Album.Length)
-                Array.Copy(Encoding.UTF8.GetBytes(.Year), 0, TAG, 93, .Year.Length)
-                Array.Copy(Encoding.UTF8.GetBytes(.Comment), 0, TAG, 97, .Comment.Length)
+                ' Each field takes its encoded bytes up to the field width.
+                Array.Copy(bTitel, 0, TAG, 3, Math.Min(bTitel.Length, 30))
+                Array.Copy(Encoding.UTF8.GetBytes(.Artist), 0, TAG, 33, Math.Min(Encoding.UTF8.GetByteCount(.Artist), 30))
+                Array.Copy(Encoding.UTF8.GetBytes(.Album), 0, TAG, 63, Math.Min(Encoding.UTF8.GetByteCount(.Album), 30))
+                Array.Copy(Encoding.UTF8.GetBytes(.Year), 0, TAG, 93, Math.Min(Encoding.UTF8.GetByteCount(.Year), 4))
+                Array.Copy(Encoding.UTF8.GetBytes(.Comment), 0, TAG, 97, Math.Min(Encoding.UTF8.GetByteCount(.Comment), 30))
                 TAG(127) = .GenreID
             End With
 
@@ -595,7 +598,7 @@ Public Class clsV2Frame
                     ' Standard T###-Felder
                     Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myValue))
                 Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XX")   'WXX bleibt außen vor, s.u.
-                    Return Encoding.UTF7.GetBytes(myValue)                  ' Standard W###-Felder
+                    Return Encoding.GetEncoding(28591).GetBytes(myValue)    ' Standard W###-Felder
                 Case myID.Equals("COM")                                     ' COM-Feld
                     ' Encoding byte, 3 language bytes, the description, a 00 00 terminator, then
                     ' the value.
@@ -603,7 +606,7 @@ Public Class clsV2Frame
                 Case myID.Equals("TXX")                                     ' TXX-Feld
                     Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, GibUnicodeBytesMitBOM(myValue))
                 Case myID.Equals("WXX")                                     ' WXX-Feld
-                    Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, Encoding.UTF7.GetBytes(myValue))
+                    Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, Encoding.GetEncoding(28591).GetBytes(myValue))
                 Case Else
             End Select
 
@@ -641,7 +644,7 @@ Public Class clsV2Frame
                         myEncryption = br.ReadByte
                         myDescription = GibDescriptionString(br)
                         ' The description uses the frame's encoding. The URL after it is decoded
-                        ' as UTF-7.
+                        ' as ISO-8859-1.
                         myEncryption = 0
                     Case Else
                         ' Unknown IDs are kept as raw bytes only, and Value then returns Base64.

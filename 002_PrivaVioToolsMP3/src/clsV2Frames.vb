@@ -114,6 +114,8 @@ Public NotInheritable Class clsV2Frames
             Else
             End If
         Catch ex As Exception
+            ' Nothing would be taken as no frames, so a written tag would lose them all.
+            Throw
         End Try
     End Function
 

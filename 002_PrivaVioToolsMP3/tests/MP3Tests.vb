@@ -6,13 +6,13 @@ Public Class LesenTests
 
     <Fact>
     Public Sub ReadsV23TagV1TagAndAudio()
-        Dim kopf() As Byte = Tag(3, {Frame("TIT2", Text("Titel")), Frame("TPE1", Text("Artist")),
+        Dim kopf() As Byte = Tag(3, {Frame("TIT2", Text("Titel")), Frame("TPE1", Text("Rock+Roll")),
                                      Frame("COMM", Comm("c1", "Hallo")), Frame("APIC", {1, 2, 3})})
         Dim m As MP3Main = Lies(Datei(kopf, Audio, V1("V1 Titel", "V1 Artist", 13)))
         Assert.Equal(3, CInt(m.TagHead.Major))
         Assert.Equal(4, m.Frames.Count)
         Assert.Equal("Titel", m.GetFrameValue(V2TagFields.SongName))
-        Assert.Equal("Artist", m.Frames.FindeFrames("TPE1")(0).Value)
+        Assert.Equal("Rock+Roll", m.Frames.FindeFrames("TPE1")(0).Value)
         Dim kommentar = m.Frames.FindeFrames(V2TagFields.COMM_Comments, "c1")(0)
         Assert.Equal("Hallo", kommentar.Value)
         Assert.Equal("eng", kommentar.Language)
@@ -178,13 +178,20 @@ Public Class SchreibenTests
     Public Sub WritesAChangedTagToTheSameFileAndToAnUntaggedFile()
         Dim p As String = Datei(Tag(3, {Frame("TIT2", Text("Alt"))}), Audio)
         Dim m As MP3Main = Lies(p)
-        m.AddOrUpdateFrame(V2TagFields.SongName, "Neu")
+        m.AddOrUpdateFrame(V2TagFields.SongName, "Neü")
         m.AddOrUpdateFrame(V2TagFields.TXXX_User_defined_text_information_frame, "Wert", "Feld")
+        Dim link As String = "http://x.de/?a=1&b=2_3#c"
+        m.AddOrUpdateFrame(V2TagFields.WXXX_User_defined_URL_link_frame, link, "Seite")
+        Assert.True(m.WriteSF())
+        ' the second write reads the audio behind the first write's larger tag
         Assert.True(m.WriteSF())
         Dim n As MP3Main = Lies(p)
-        Assert.Equal("Neu", n.GetFrameValue(V2TagFields.SongName))
+        Assert.Equal("Neü", n.GetFrameValue(V2TagFields.SongName))
         Assert.Equal("Wert", n.Frames.FindeFrames("TXXX", "Feld")(0).Value)
-        Assert.Equal("Neu", n.V1Tag.Titel)
+        Assert.Equal("Neü", n.V1Tag.Titel)
+        Assert.Equal(link, n.Frames.FindeFrames("WXXX", "Seite")(0).Value)
+        Assert.Contains(link, System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(p)))
+        Assert.Equal(Audio, n.SoundDaten)
 
         Dim roh As String = Datei(Audio)
         Dim u As MP3Main = Lies(roh)
