@@ -391,15 +391,17 @@ Public Class WinAmpRemote
         Dim ret As Boolean
         Dim val As String
 
-        If Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Winamp") Is Nothing = False Then
-            ' GetValue("") reads the key's default value, which is taken as the install
-            ' folder.
-            val = CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Winamp").GetValue(""))
-            If System.IO.File.Exists(val & "\Winamp.exe") Then
-                MyWAExe = val & "\Winamp.exe"
-                ret = True
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Winamp")
+            If key Is Nothing = False Then
+                ' GetValue("") reads the key's default value, which is taken as the install
+                ' folder.
+                val = CStr(key.GetValue(""))
+                If System.IO.File.Exists(val & "\Winamp.exe") Then
+                    MyWAExe = val & "\Winamp.exe"
+                    ret = True
+                End If
             End If
-        End If
+        End Using
         Return ret
     End Function
     Public Shared Sub WAPlaySong(ByVal fname As String)
@@ -409,10 +411,14 @@ Public Class WinAmpRemote
                 If Not WinAMP_FindWindow() Then
                     'ka, ob winamp offen ist, wenn nicht, dann wirds aufgemacht
                     WinAMP_Start()
+                    ' Shell does not wait, so the player's window is looked for until it exists,
+                    ' for up to 10 seconds.
+                    Dim bis As Date = Now.AddSeconds(10)
+                    Do Until WinAMP_FindWindow() OrElse Now > bis
+                        System.Threading.Thread.Sleep(100)
+                    Loop
                 End If
-                ' Looked up again so a player started just above is used. Because Shell does
-                ' not wait, the window may not exist yet, and the calls below would then show
-                ' the not-found message.
+                ' Looked up again so a player started just above is used.
                 Call WinAMP_FindWindow()
                 Call WinAMP_ClearPlaylist()
                 Call WinAMP_OpenFile(fname)

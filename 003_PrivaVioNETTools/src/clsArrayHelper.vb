@@ -78,7 +78,8 @@ Public Class clsArrayHelper
                 SListe.Add(I)
             Next
             Dim l As New List(Of Object())
-            GibWerteListe(SListe, l)
+            ' Without sort columns the root is a leaf, and the rows keep their order.
+            If SListe.SList Is Nothing Then l.AddRange(Werte) Else GibWerteListe(SListe, l)
             Return l
         End Function
         ''' <summary>
@@ -149,6 +150,7 @@ Public Class clsArrayHelper
         ''' Werte.
         ''' </summary>
         Private Class SortierteSpalte
+            Public Shared ReadOnly LeerWert As New Object
             Public SList As SortedList(Of Object, SortierteSpalte)
             Public Werte As List(Of Object()) = Nothing
             Private SortIndex As Integer
@@ -157,14 +159,16 @@ Public Class clsArrayHelper
             Public Sub Add(ByVal Werte() As Object)
                 If (Not Me.SortSpaltenArray Is Nothing) AndAlso (Me.SortIndex <= (Me.SortSpaltenArray.Length - 1)) Then
                     Dim indx As Integer = Me.SortSpaltenArray(Me.SortIndex).Index
+                    ' SortedList takes no Nothing key, so an empty value is keyed by LeerWert.
+                    Dim key As Object = If(Werte(indx), LeerWert)
                     ' The first row with a new key value creates the child level for the next sort
                     ' column.
-                    If Me.SList.ContainsKey(Werte(indx)) = False Then
-                        Me.SList.Add(Werte(indx), New SortierteSpalte(Me.SortIndex + 1, Me.SortSpaltenArray))
+                    If Me.SList.ContainsKey(key) = False Then
+                        Me.SList.Add(key, New SortierteSpalte(Me.SortIndex + 1, Me.SortSpaltenArray))
                     End If
                     ' Rows with an equal key share one child, so ties are decided by the next
                     ' column.
-                    Me.SList(Werte(indx)).Add(Werte)
+                    Me.SList(key).Add(Werte)
                 Else
                     If Me.Werte Is Nothing Then
                         Me.Werte = New List(Of Object())
@@ -194,13 +198,16 @@ Public Class clsArrayHelper
             End Sub
 
             ''' <summary>
-            ''' Compares late-bound. If the comparison throws, for example on mismatched types, the
-            ''' values count as equal. SortedList then treats them as the same key, and their rows
-            ''' end up in one group.
+            ''' Compares late-bound, as DataType when one is set; LeerWert compares as Nothing. If the
+            ''' comparison throws, for example on mismatched types, the values count as equal.
+            ''' SortedList then treats them as the same key, and their rows end up in one group.
             ''' </summary>
             Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer(Of Object).Compare
                 Dim Vgl As Integer = 0
+                If x Is SortierteSpalte.LeerWert Then x = Nothing
+                If y Is SortierteSpalte.LeerWert Then y = Nothing
                 Try
+                    If Not Me.DataType Is GetType(Object) Then x = CTypeDynamic(x, Me.DataType) : y = CTypeDynamic(y, Me.DataType)
                     If x < y Then
                         Vgl = -1
                     ElseIf x = y Then

@@ -51,17 +51,18 @@ Public Class clsIO
 
     ''' <summary>
     ''' Raised on the copy thread, so Windows Forms handlers must marshal to the UI thread. On
-    ''' failure zfnam is Nothing and Fehler holds the message.
+    ''' failure zfnam is Nothing and Fehler holds the message; qfnam is Nothing too when a folder
+    ''' could not be listed or created.
     ''' </summary>
     Public Shared Event FileCopyInfo(ByVal qfnam As System.IO.FileInfo, ByVal zfnam As System.IO.FileInfo, ByVal kopiert As Boolean, ByVal Fehler As String)
     ''' <summary>
-    ''' Also raised when the copy stops early through Abbrechen.
+    ''' Also raised when the copy stops early through Abbrechen or on a folder error.
     ''' </summary>
     Public Shared Event FileCopyFertig()
 
     ''' <summary>
     ''' Deletes only the files directly in ordner; subfolders and their contents stay. A file that
-    ''' cannot be deleted is skipped.
+    ''' cannot be deleted is skipped. Returns True when the folder was found and gone through.
     ''' </summary>
     Public Shared Function LeereOrdner(ByVal ordner As String) As Boolean
         Dim datei As System.IO.FileInfo
@@ -74,6 +75,7 @@ Public Class clsIO
 
                     End Try
                 Next
+                LeereOrdner = True
             End If
         Catch ex As Exception
 
@@ -113,7 +115,7 @@ Public Class clsIO
             If System.IO.File.Exists(fname) Then
                 Try
                     System.IO.File.Delete(fname)
-                Finally
+                Catch
                 End Try
             End If
         End Try
@@ -131,6 +133,8 @@ Public Class clsIO
         If (New System.IO.DirectoryInfo(QuellOrdner)).Exists Then
             Try
                 MyCopyMode = Modus
+                ' A copy cancelled earlier does not stop this one.
+                MyAbbruch = False
                 ziel = New System.IO.DirectoryInfo(ZielOrdner)
                 ' The target is created before the thread starts so the worker can list it right
                 ' away.
@@ -152,7 +156,12 @@ Public Class clsIO
     End Sub
 
     Private Shared Sub FileCopyThread()
-        FileCopy(dirs(0), dirs(1))
+        Try
+            FileCopy(dirs(0), dirs(1))
+        Catch ex As Exception
+            ' A folder that cannot be listed or created ends the copy.
+            RaiseEvent FileCopyInfo(Nothing, Nothing, False, ex.Message)
+        End Try
         RaiseEvent FileCopyFertig()
     End Sub
 

@@ -117,10 +117,10 @@ Public Class RegelnTests
 
     <Fact>
     Public Sub MultiSortByColumnsDescendingAndTies()
-        Dim zeilen As Object() = {New Object() {"b", 2, "erste"}, New Object() {"a", 9, "x"}, New Object() {"b", 1, "y"}, New Object() {"b", 2, "zweite"}}
+        Dim zeilen As Object() = {New Object() {"b", 2, "erste"}, New Object() {"a", 9, "x"}, New Object() {"b", 1, "y"}, New Object() {"b", 2, "zweite"}, New Object() {Nothing, 5, "leer"}}
         Dim sortiert = New clsArrayHelper.MultiSort({New Spalte(0), New Spalte(1, True)}, zeilen).Sort
-        Assert.Equal({"x", "erste", "zweite", "y"}, sortiert.Select(Function(z) CStr(z(2))).ToArray)
-        Assert.Equal({"x", "y", "erste", "zweite"}, New clsArrayHelper.MultiSort(zeilen).Sort.Select(Function(z) CStr(z(2))).ToArray)
+        Assert.Equal({"leer", "x", "erste", "zweite", "y"}, sortiert.Select(Function(z) CStr(z(2))).ToArray)
+        Assert.Equal({"leer", "x", "y", "erste", "zweite"}, New clsArrayHelper.MultiSort(zeilen).Sort.Select(Function(z) CStr(z(2))).ToArray)
     End Sub
 
     <Fact>
@@ -165,7 +165,7 @@ Public Class IOTests
     Private Shared Function Kopiere(quelle As String, ziel As String, modus As clsIO.CopyMode) As List(Of String)
         Dim kopiert As New List(Of String)
         Dim fertig As New ManualResetEventSlim
-        Dim info As clsIO.FileCopyInfoEventHandler = Sub(q, z, ok, fehler) kopiert.Add(q.Name & ":" & ok)
+        Dim info As clsIO.FileCopyInfoEventHandler = Sub(q, z, ok, fehler) kopiert.Add(If(q Is Nothing, "-", q.Name) & ":" & ok)
         Dim ende As clsIO.FileCopyFertigEventHandler = Sub() fertig.Set()
         AddHandler clsIO.FileCopyInfo, info
         AddHandler clsIO.FileCopyFertig, ende
@@ -188,12 +188,19 @@ Public Class IOTests
         Assert.Equal("neu", File.ReadAllText(Path.Combine(ziel, "a.txt")))
         Assert.Throws(Of ApplicationException)(Sub() clsIO.FileCopyRecursive(quelle, quelle.ToUpper))
 
-        Dim abbruch As New clsIO With {.Abbrechen = True}
-        Try
-            Assert.Empty(Kopiere(quelle, quelle & "_leer", clsIO.CopyMode.NurNeue))
-        Finally
-            abbruch.Abbrechen = False
-        End Try
+        ' cancelled after its first file, a copy stops there, and the next copy runs in full
+        Dim abbruch As New clsIO
+        Dim stopp As clsIO.FileCopyInfoEventHandler = Sub(q, z, ok, fehler) abbruch.Abbrechen = True
+        AddHandler clsIO.FileCopyInfo, stopp
+        Assert.Equal({"a.txt:True"}, Kopiere(quelle, quelle & "_halb", clsIO.CopyMode.NurNeue))
+        RemoveHandler clsIO.FileCopyInfo, stopp
+        Assert.Equal({"a.txt:True", "b.txt:True"}, Kopiere(quelle, quelle & "_neu", clsIO.CopyMode.NurNeue))
+
+        ' a target subfolder that cannot be made is reported, and the copy still ends
+        Dim gesperrt As String = quelle & "_gesperrt"
+        Directory.CreateDirectory(gesperrt)
+        File.WriteAllText(Path.Combine(gesperrt, "Unter"), "eine Datei")
+        Assert.Equal({"a.txt:True", "-:False"}, Kopiere(quelle, gesperrt, clsIO.CopyMode.NurNeue))
     End Sub
 
     <Fact>

@@ -95,10 +95,12 @@ Public Class WinampTests
         Assert.True(WinAmpRemote.WA_INIT())
         Assert.Equal(Path.Combine(ordner, "Winamp.exe"), WinAmpRemote.WinampExe.Replace("\", "/"))
         Assert.False(WinAmpRemote.WinAMP_FindWindow())
-        Assert.True(WinAmpRemote.WinAMP_Start())
-        Warte(AddressOf WinAmpRemote.WinAMP_FindWindow)
-
-        WinAmpRemote.WAPlaySong(lied)
+        ' the player is not running: WAPlaySong starts it and waits for its window; on its own
+        ' thread, so that a not-found message fails the test instead of blocking it
+        Dim spielen As New Thread(Sub() WinAmpRemote.WAPlaySong(lied)) With {.IsBackground = True}
+        spielen.Start()
+        Assert.True(spielen.Join(20000))
+        Assert.True(WinAmpRemote.WinAMP_FindWindow())
         Warte(Function() WinAmpRemote.WinAMP_GetTrackLength() = 30)
         WinAmpRemote.WinAMP_SendCommandMessage(WinAmpRemote.WA_PLAY)
         Assert.Equal("PLAYING", WinAmpRemote.WinAMP_GetStatus())
