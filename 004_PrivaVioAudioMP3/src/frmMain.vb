@@ -597,11 +597,14 @@ Public Class frmMain
 
                 Next
                 aktmp3.V2ToV1()
-                aktmp3.WriteSF()
+                ' A failed write is passed on, so the caller does not count the file as tagged.
+                If Not aktmp3.WriteSF() Then Throw New IOException(MP3File)
+            Else
+                Throw New IOException(MP3File)
             End If
 
         Catch ex As Exception
-
+            Throw
 
         Finally
             Application.DoEvents()

@@ -84,12 +84,13 @@ Public Class ucExplorer
 
     Private Sub tvExplorer_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles tvExplorer.BeforeExpand
         Try
-            ' Only the first expand loads subfolders. Clearing removes the placeholder, so later
-            ' expands keep the loaded children. The root has no placeholder and is never reloaded.
+            ' Only the first expand that lists the folder loads subfolders. Clearing removes the
+            ' placeholder, so later expands keep the loaded children. The root has no placeholder
+            ' and is never reloaded.
             If e.Node.Nodes.ContainsKey(DummyName) Then
-                e.Node.Nodes.Clear()
                 Dim DInfo As New IO.DirectoryInfo(GibPfad(e.Node))
                 Dim Verz() As DirectoryInfo = DInfo.GetDirectories
+                e.Node.Nodes.Clear()
                 For i As Integer = 0 To Verz.Length - 1
                     Dim DVerz As IO.DirectoryInfo = Verz(i)
                     Try
@@ -105,7 +106,9 @@ Public Class ucExplorer
                 Next
             End If
         Catch ex As Exception
-
+            ' A folder that cannot be listed, such as a drive that is not ready, keeps its
+            ' placeholder and stays closed, so the next expand tries again.
+            e.Cancel = True
         End Try
     End Sub
 

@@ -15,6 +15,15 @@ Public Class KorbTests
                 knoten = knoten.Nodes(teil)
                 Assert.NotNull(knoten)
             Next
+            ' a folder that cannot be listed loads its subfolders once it can be
+            Directory.CreateDirectory(Path.Combine(o, "Unter"))
+            Directory.Move(o, o & "_weg")
+            knoten.Expand()
+            Pumpe(50)
+            Directory.Move(o & "_weg", o)
+            knoten.Expand()
+            Pumpe(50)
+            Assert.NotNull(knoten.Nodes("Unter"))
             baum.SelectedNode = knoten
             Pumpe(100)
             Assert.Equal({"a.mp3", "b.mp3", "c.mp3"}, f.LBDateien.Items.Cast(Of FileInfo).Select(Function(x) x.Name).OrderBy(Function(x) x).ToArray)

@@ -161,6 +161,13 @@ Public Class TagTests
             f.TagTab.AddtblFramesRow("TXXX", "", "Wert", "Feld", 1, Guid.NewGuid, V2TagFields.TXXX_User_defined_text_information_frame, True)
             Pumpe(300)
             f.tsbWriteTagToActiveFile.PerformClick()
+            ' a file that cannot be read any more is reported, not passed over
+            File.Move(datei, datei & ".weg")
+            Using d As New Dialoge(DialogResult.OK)
+                f.tsbWriteTagToActiveFile.PerformClick()
+                Assert.Equal({datei}, d.Meldungen)
+            End Using
+            File.Move(datei & ".weg", datei)
         End Using
         Dim m As New MP3Main
         Assert.True(m.ReadSF(datei))
