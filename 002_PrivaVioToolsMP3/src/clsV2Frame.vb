@@ -202,7 +202,7 @@ Public MustInherit Class clsBasisV2Frame
     ''' </summary>
     Private Sub EntferneNullBytesAmEnde(ByRef txtBytes() As Byte)
         While txtBytes.Length > 1
-            If txtBytes(txtBytes.Length - 1) = Convert.ToByte(0) Then
+            If txtBytes(txtBytes.Length - 1) = 0 Then
                 ReDim Preserve txtBytes(0 To txtBytes.Length - 2)
             Else
                 Exit While
@@ -228,9 +228,9 @@ Public MustInherit Class clsBasisV2Frame
             Select Case myEncryption
                 Case 1
                     If txtBytes.Length >= 2 Then
-                        If True AndAlso txtBytes(0) = 255 AndAlso txtBytes(1) = 254 Then
+                        If txtBytes(0) = 255 AndAlso txtBytes(1) = 254 Then
                             GibValueString = Encoding.Unicode.GetString(txtBytes, 2, txtBytes.Length - 2)
-                        ElseIf True = (txtBytes(0) = 254 AndAlso txtBytes(1) = 255) Then
+                        ElseIf txtBytes(0) = 254 AndAlso txtBytes(1) = 255 Then
                             GibValueString = Encoding.BigEndianUnicode.GetString(txtBytes, 2, txtBytes.Length - 2)
                         Else
                             GibValueString = Encoding.Unicode.GetString(txtBytes)
@@ -432,11 +432,11 @@ Public Class clsV1Tag
             With Me
                 ' Fields that trim to empty leave the current value, because the setters ignore
                 ' empty strings.
-                .Titel = (Encoding.UTF8.GetString((br.ReadBytes(30))) & "").Trim
-                .Artist = (Encoding.UTF8.GetString((br.ReadBytes(30))) & "").Trim
-                .Album = (Encoding.UTF8.GetString((br.ReadBytes(30))) & "").Trim
-                .Year = (Encoding.UTF8.GetString((br.ReadBytes(4))) & "").Trim
-                .Comment = (Encoding.UTF8.GetString((br.ReadBytes(30))) & "").Trim
+                .Titel = Encoding.UTF8.GetString(br.ReadBytes(30)).Trim
+                .Artist = Encoding.UTF8.GetString(br.ReadBytes(30)).Trim
+                .Album = Encoding.UTF8.GetString(br.ReadBytes(30)).Trim
+                .Year = Encoding.UTF8.GetString(br.ReadBytes(4)).Trim
+                .Comment = Encoding.UTF8.GetString(br.ReadBytes(30)).Trim
                 .GenreID = br.ReadByte
             End With
         Catch ex As Exception

@@ -251,7 +251,7 @@ Public Class clsV3Frame
                     Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XXX")
                         ' Bei Weblinks steht in www.. immer die Seite, d.H kein Encoding-Byte
                         xData = System.Text.Encoding.GetEncoding(28591).GetBytes(myValue)
-                    Case Is = myID.Equals("COMM")
+                    Case myID.Equals("COMM")
                         ' The language is written as raw ASCII and the reader takes exactly 3
                         ' bytes, so it must be 3 characters. The 0, 0 pair ends the description,
                         ' as GibDescriptionString expects for encoding 1.
@@ -259,11 +259,11 @@ Public Class clsV3Frame
                             System.Text.Encoding.ASCII.GetBytes(myLanguage), _
                             GibUnicodeBytesMitBOM(myDescription), _
                             New Byte() {0, 0}, GibUnicodeBytesMitBOM(myValue)})
-                    Case Is = myID.Equals("TXXX")
+                    Case myID.Equals("TXXX")
                         xData = VerbindeByteArrays(New Byte()() {New Byte() {1}, _
                             GibUnicodeBytesMitBOM(myDescription), _
                             New Byte() {0, 0}, GibUnicodeBytesMitBOM(myValue)})
-                    Case Is = myID.Equals("WXXX")
+                    Case myID.Equals("WXXX")
                         xData = VerbindeByteArrays(New Byte()() {New Byte() {1}, _
                             GibUnicodeBytesMitBOM(myDescription), _
                             New Byte() {0, 0}, System.Text.Encoding.GetEncoding(28591).GetBytes(myValue)})
@@ -293,23 +293,23 @@ Public Class clsV3Frame
                         Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XXX")
                             ' Bei Weblinks steht in www.. immer die Seite, d.H kein Encoding-Byte
 
-                        Case Is = myID.Equals("COMM")
+                        Case myID.Equals("COMM")
                             ' Komment
                             myEncryption = br.ReadByte() ' = 1
                             Me.Language = System.Text.Encoding.UTF7.GetString(br.ReadBytes(3))
                             myDescription = GibDescriptionString(br)
-                        Case Is = myID.Equals("TXXX")
+                        Case myID.Equals("TXXX")
                             ' Frei definierbare Textinfos
                             myEncryption = br.ReadByte() ' = 1
                             myDescription = GibDescriptionString(br)
-                        Case Is = myID.Equals("WXXX")
+                        Case myID.Equals("WXXX")
                             ' Frei definierbare Link-Infos
                             myEncryption = br.ReadByte() ' = 1
                             myDescription = GibDescriptionString(br)
                             ' The description used the frame's encoding byte, but the link after
                             ' it has none. The value is therefore read with encoding 0.
                             myEncryption = 0
-                        Case Is = myID.Equals("MCDI")
+                        Case myID.Equals("MCDI")
                             ' bisher nur anhand der Wiener Philharmoniker Tracks untersucht:
                             ' das Problem sind die 4-6ten Bytes mit { 2, 4, 8, 194(!), 132,...}
                             ' 1.) Die "0, 1, 4, 2" deuten auf eine FF-FE-Codierung hin, nicht aber auf die UTF8-FeFF, wie wir es gewohnt sind.
