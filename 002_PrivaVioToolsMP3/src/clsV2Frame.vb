@@ -20,7 +20,7 @@ Public MustInherit Class clsBasisV2Frame
     Protected myIsStringValue As Boolean = True
     Protected myValue As String = ""
     Protected myDescription As String = ""
-    Protected myEncryption As Byte = 0
+    Protected myTextEncoding As Byte = 0
     Protected myLanguage As String = "xxx"
     Protected myIDLength As Integer = 4
     Protected myTAGHeadLength As Integer = 10
@@ -92,12 +92,12 @@ Public MustInherit Class clsBasisV2Frame
         End Set
     End Property
 
-    Public Property Encryption() As Byte
+    Public Property TextEncoding() As Byte
         Get
-            Encryption = myEncryption
+            TextEncoding = myTextEncoding
         End Get
         Set(ByVal Value As Byte)
-            myEncryption = Value
+            myTextEncoding = Value
         End Set
     End Property
 
@@ -208,7 +208,7 @@ Public MustInherit Class clsBasisV2Frame
                 Exit While
             End If
         End While
-        If Encryption > 0 AndAlso Encryption < 3 AndAlso txtBytes.Length Mod 2 <> 0 Then
+        If TextEncoding > 0 AndAlso TextEncoding < 3 AndAlso txtBytes.Length Mod 2 <> 0 Then
             ReDim Preserve txtBytes(0 To txtBytes.Length)
         End If
     End Sub
@@ -225,7 +225,7 @@ Public MustInherit Class clsBasisV2Frame
             ' In encoding 1, FF FE selects little-endian and FE FF big-endian, and the BOM is
             ' skipped. Without a BOM, little-endian is used. Fewer than 2 bytes decode as UTF-8.
             ' Encoding 3 decodes as UTF-8, every other encoding as ISO-8859-1. Errors return "".
-            Select Case myEncryption
+            Select Case myTextEncoding
                 Case 1
                     If txtBytes.Length >= 2 Then
                         If txtBytes(0) = 255 AndAlso txtBytes(1) = 254 Then
@@ -629,23 +629,23 @@ Public Class clsV2Frame
                 Select Case True
                     Case myID.StartsWith("T") AndAlso Not myID.EndsWith("XX")
                         ' Standard T###-Felder
-                        myEncryption = br.ReadByte
-                    ' URL frames have no encoding byte, so myEncryption is left as it is.
+                        myTextEncoding = br.ReadByte
+                    ' URL frames have no encoding byte, so myTextEncoding is left as it is.
                     Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XX")
                         ' Standard W###-Felder
                     Case myID.Equals("COM")
-                        myEncryption = br.ReadByte
+                        myTextEncoding = br.ReadByte
                         Language = Encoding.UTF7.GetString(br.ReadBytes(3))
                         myDescription = GibDescriptionString(br)
                     Case myID.Equals("TXX")
-                        myEncryption = br.ReadByte
+                        myTextEncoding = br.ReadByte
                         myDescription = GibDescriptionString(br)
                     Case myID.Equals("WXX")
-                        myEncryption = br.ReadByte
+                        myTextEncoding = br.ReadByte
                         myDescription = GibDescriptionString(br)
                         ' The description uses the frame's encoding. The URL after it is decoded
                         ' as ISO-8859-1.
-                        myEncryption = 0
+                        myTextEncoding = 0
                     Case Else
                         ' Unknown IDs are kept as raw bytes only, and Value then returns Base64.
                         myIsStringValue = False
@@ -671,7 +671,7 @@ Public Class clsV2Frame
     ''' </summary>
     Protected Function GibDescriptionString(ByVal br As BinaryReader) As String
         Dim sIndex As Integer
-        If myEncryption <> 1 Then
+        If myTextEncoding <> 1 Then
             sIndex = Array.IndexOf(Of Byte)(myDataBytes, 0, CInt(br.BaseStream.Position))
         Else
             sIndex = CInt(br.BaseStream.Position)
@@ -688,7 +688,7 @@ Public Class clsV2Frame
             aktVal = GibValueString(br.ReadBytes(CInt(sIndex - br.BaseStream.Position)))
         End If
         ' Skips one terminator byte, or two in encoding 1.
-        br.ReadBytes(CInt(IIf(myEncryption <> 1, 1, 2)))
+        br.ReadBytes(CInt(IIf(myTextEncoding <> 1, 1, 2)))
 
         Return aktVal
     End Function

@@ -288,27 +288,27 @@ Public Class clsV3Frame
                     Select Case True
                         Case myID.StartsWith("T") AndAlso Not myID.EndsWith("XXX")
                             ' Bei Textframes ist das 1. Byte der Daten das Encoding-Byte, folglich:
-                            myEncryption = br.ReadByte()
+                            myTextEncoding = br.ReadByte()
                         ' URL frames carry no encoding byte, so all the data is the value.
                         Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XXX")
                             ' Bei Weblinks steht in www.. immer die Seite, d.H kein Encoding-Byte
 
                         Case myID.Equals("COMM")
                             ' Komment
-                            myEncryption = br.ReadByte() ' = 1
+                            myTextEncoding = br.ReadByte() ' = 1
                             Me.Language = System.Text.Encoding.UTF7.GetString(br.ReadBytes(3))
                             myDescription = GibDescriptionString(br)
                         Case myID.Equals("TXXX")
                             ' Frei definierbare Textinfos
-                            myEncryption = br.ReadByte() ' = 1
+                            myTextEncoding = br.ReadByte() ' = 1
                             myDescription = GibDescriptionString(br)
                         Case myID.Equals("WXXX")
                             ' Frei definierbare Link-Infos
-                            myEncryption = br.ReadByte() ' = 1
+                            myTextEncoding = br.ReadByte() ' = 1
                             myDescription = GibDescriptionString(br)
                             ' The description used the frame's encoding byte, but the link after
                             ' it has none. The value is therefore read with encoding 0.
-                            myEncryption = 0
+                            myTextEncoding = 0
                         Case myID.Equals("MCDI")
                             ' bisher nur anhand der Wiener Philharmoniker Tracks untersucht:
                             ' das Problem sind die 4-6ten Bytes mit { 2, 4, 8, 194(!), 132,...}
@@ -319,7 +319,7 @@ Public Class clsV3Frame
                                 ' Length > 4 guarantees that indexes 1 and 3 exist. Zero bytes at
                                 ' both are taken as two-byte text.
                                 If myDataBytes(1) = 0 And myDataBytes(3) = 0 Then
-                                    myEncryption = 1
+                                    myTextEncoding = 1
                                 End If
                             End If
                         Case Else
@@ -345,9 +345,8 @@ Public Class clsV3Frame
     ''' with a 00 00 pair; other encodings end with a single 00.
     ''' </summary>
     Protected Function GibDescriptionString(ByVal br As IO.BinaryReader) As String
-        ' myEncryption = TextEncodingByte!
         Dim index As Integer
-        If myEncryption <> 1 Then
+        If myTextEncoding <> 1 Then
             ' IndexOf returns -1 when no 00 follows, which yields an empty description.
             index = Array.IndexOf(myDataBytes, Byte.MinValue, CInt(br.BaseStream.Position))
         Else
@@ -366,7 +365,7 @@ Public Class clsV3Frame
             retval = GibValueString(br.ReadBytes(index - br.BaseStream.Position))
         End If
         ' Skips the terminator. At stream end, ReadBytes returns fewer bytes without error.
-        br.ReadBytes(IIf(myEncryption <> 1, 1, 2))
+        br.ReadBytes(IIf(myTextEncoding <> 1, 1, 2))
 
         Return retval
     End Function

@@ -848,7 +848,7 @@ Public Class frmMain
                             If Not aktFrame Is Nothing AndAlso Not aktFrame.IsStringValue Then
                                 Try
                                     Dim neuerTtext As String = ""
-                                    If aktFrame.Encryption = 1 Then
+                                    If aktFrame.TextEncoding = 1 Then
                                         neuerTtext = System.Text.Encoding.Unicode.GetString(System.Convert.FromBase64String(aktFrame.Value))
                                     Else
                                         neuerTtext = System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(aktFrame.Value))
