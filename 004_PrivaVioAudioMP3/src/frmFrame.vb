@@ -37,10 +37,10 @@ Public Class frmFrame
             End Set
         End Property
 
-        Public Sub New(ByVal ID As String, ByVal Description As String, ByVal iFRameID As Integer)
+        Public Sub New(ByVal ID As String, ByVal Description As String, ByVal iFrameID As Integer)
             myID = ID
             myDescription = Description
-            myiFrameID = iFRameID
+            myiFrameID = iFrameID
         End Sub
 
         Public Class FrameSort
@@ -121,12 +121,10 @@ Public Class frmFrame
                                                                 TBDescription.Text.Replace("'", "''")))
                 End If
                 If rows.Length > 0 Then 'Entscheide!
-                    ' OkCancel (1) Or AbortRetryIgnore (2) gives 3, the Yes/No/Cancel set;
                     ' DefaultButton3 makes Cancel the default.
                     Select Case MsgBox(My.Resources.Strings.StrUniqueFrameHint & vbCr & _
                                        My.Resources.Strings.strUpdateFramewithCData, MsgBoxStyle.Question Or _
-                                                                                     MsgBoxStyle.OkCancel Or _
-                                                                                     MsgBoxStyle.AbortRetryIgnore Or _
+                                                                                     MsgBoxStyle.YesNoCancel Or _
                                                                                      MsgBoxStyle.DefaultButton3)
                         Case MsgBoxResult.Yes
                             ' Appending an empty string turns Nothing into an empty string.
@@ -142,7 +140,7 @@ Public Class frmFrame
                                 myFrame.Description, _
                                 TBValue.Text & "", _
                                 TBDescription.Text & "", _
-                                1, _
+                                frmMain.FrameStatus.Schreiben, _
                                 Guid.NewGuid, _
                                 myFrame.iFrameID, True)
                     Me.DialogResult = Windows.Forms.DialogResult.OK

@@ -391,15 +391,13 @@ Public Class frmMain
 
     Private Sub dgvTagFrames_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvTagFrames.CellClick
         Dim tfr As ID3V2Tag.tblFramesRow
-        Dim tfr2 As ID3V2Tag.tblFramesRow
 
         Try
             If e.ColumnIndex >= 0 AndAlso dgvTagFrames.Columns(e.ColumnIndex).Name = STR_AktionBild Then
                 tfr = TagTab.FindByPK(CType(dgvTagFrames.Rows(e.RowIndex).Cells("PK").Value, Guid))
                 If Not tfr Is Nothing Then
-                    tfr2 = tfr
-                    tfr2.Aktion += 1
-                    If tfr.Aktion > 2 Then tfr.Aktion = 0
+                    tfr.Aktion += 1
+                    If tfr.Aktion > FrameStatus.Löschen Then tfr.Aktion = FrameStatus.Halten
 
                 End If
             End If
@@ -931,7 +929,7 @@ Public Class frmMain
             End If
         ElseIf e.Button = MouseButtons.None Then
             Dim indexOfItemUnderMouse As Integer = LBDateien.IndexFromPoint(e.Location)
-            If indexOfItemUnderMouse <> -1 Then
+            If indexOfItemUnderMouse <> ListBox.NoMatches Then
                 Dim aktFI As FileInfo = DirectCast(LBDateien.Items(indexOfItemUnderMouse), FileInfo)
                 ToolTip.SetToolTip(LBDateien, String.Format("Folder: {1}{0}Size: {2}{0}Created: {3}", vbCrLf, aktFI.Directory, Format(aktFI.Length / 1000000, "0.000 MB"), aktFI.CreationTime))
             Else
