@@ -209,7 +209,7 @@ Public Class clsINI_RW
                                         ByVal sIniFile As String) As Boolean
         ' Stays False if building the string or the API call throws, including when KeyVals is
         ' Nothing.
-        Dim bRetlts As Boolean
+        Dim bResult As Boolean
         ' If you don't get expected results, make sure the file is writeable.
 
         Try
@@ -218,13 +218,13 @@ Public Class clsINI_RW
             nKeyVals = MachSectionString(KeyVals)
             ' The API replaces every key in the section with the given list. Keys left out of
             ' KeyVals are removed from the file.
-            bRetlts = WritePrivateProfileSection(sSection, Encoding.Default.GetBytes(nKeyVals), sIniFile) <> 0
+            bResult = WritePrivateProfileSection(sSection, Encoding.Default.GetBytes(nKeyVals), sIniFile) <> 0
 
         Catch ex As Exception
 
         End Try
 
-        Return bRetlts
+        Return bResult
 
     End Function
 
