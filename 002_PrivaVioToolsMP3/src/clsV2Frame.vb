@@ -521,7 +521,7 @@ Public Class clsV2Frame
                 If CheckForSize(br) Then
                     ' Reading starts right after the 6-byte header, whatever CheckForSize did with
                     ' the reader.
-                    br.BaseStream.Position = myStartposition + 6
+                    br.BaseStream.Position = myStartposition + myTAGHeadLength
                     myDataBytes = br.ReadBytes(mySize)
                     HoleFrameDaten()
                     Return True
