@@ -363,9 +363,9 @@ Public Class WinAmpRemote
         Dim success As Double
 
         If System.IO.File.Exists(strFilename) Then
-            ' The path is quoted so spaces survive on the command line. Window style 1 is
-            ' normal with focus. If the file does not exist, nothing is started.
-            success = Shell(MyWAExe & " /ADD " & vbQuote & strFilename & vbQuote, 1)
+            ' The path is quoted so spaces survive on the command line. If the file does not
+            ' exist, nothing is started.
+            success = Shell(MyWAExe & " /ADD " & vbQuote & strFilename & vbQuote, AppWinStyle.NormalFocus)
             If success <> 0 Then
                 Return True
             Else

@@ -82,7 +82,7 @@ Public Class clsFormHelper
     ''' </summary>
     Public Shared Sub ListViewDoubleBuffer(ByVal lv As System.Windows.Forms.ListView, ByVal An As Boolean)
         Try
-            Dim LvStyle As IntPtr = SendMessage(lv.Handle, LVM_GETEXTENDEDLISTVIEWSTYLE, 0, CType(0, IntPtr))
+            Dim LvStyle As IntPtr = SendMessage(lv.Handle, LVM_GETEXTENDEDLISTVIEWSTYLE, 0, IntPtr.Zero)
             If An = True Then
                 'Item-Ränder aktivieren
                 LvStyle = CType((CType(LvStyle, Integer) Or LVS_EX_BORDERSELECT), IntPtr)
