@@ -27,6 +27,8 @@ Public MustInherit Class clsBasisV2Frame
     Protected myDataBytes() As Byte
     Protected mySize As Integer
     Protected myStartposition As Integer
+    ''' <summary>ISO-8859-1: text of encoding 0 and URL links.</summary>
+    Protected Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
 
     Public MustOverride ReadOnly Property iFrameID() As Integer
     Public MustOverride Function CheckForValidFrame(ByVal br As System.IO.BinaryReader) As Boolean Implements IV2Frame.CheckForValidFrame
@@ -241,7 +243,7 @@ Public MustInherit Class clsBasisV2Frame
                 Case 3
                     GibValueString = Encoding.UTF8.GetString(txtBytes)
                 Case Else
-                    GibValueString = Encoding.GetEncoding(28591).GetString(txtBytes)
+                    GibValueString = Latin1.GetString(txtBytes)
             End Select
         Catch ex As Exception
         End Try
@@ -598,7 +600,7 @@ Public Class clsV2Frame
                     ' Standard T###-Felder
                     Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myValue))
                 Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XX")   'WXX bleibt außen vor, s.u.
-                    Return Encoding.GetEncoding(28591).GetBytes(myValue)    ' Standard W###-Felder
+                    Return Latin1.GetBytes(myValue)                         ' Standard W###-Felder
                 Case myID.Equals("COM")                                     ' COM-Feld
                     ' Encoding byte, 3 language bytes, the description, a 00 00 terminator, then
                     ' the value.
@@ -606,7 +608,7 @@ Public Class clsV2Frame
                 Case myID.Equals("TXX")                                     ' TXX-Feld
                     Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, GibUnicodeBytesMitBOM(myValue))
                 Case myID.Equals("WXX")                                     ' WXX-Feld
-                    Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, Encoding.GetEncoding(28591).GetBytes(myValue))
+                    Return VerbindeByteArrays({1}, GibUnicodeBytesMitBOM(myDescription), {0, 0}, Latin1.GetBytes(myValue))
                 Case Else
             End Select
 

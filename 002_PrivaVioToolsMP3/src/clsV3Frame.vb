@@ -250,7 +250,7 @@ Public Class clsV3Frame
                             GibUnicodeBytesMitBOM(myValue)})
                     Case myID.StartsWith("W") AndAlso Not myID.EndsWith("XXX")
                         ' Bei Weblinks steht in www.. immer die Seite, d.H kein Encoding-Byte
-                        xData = System.Text.Encoding.GetEncoding(28591).GetBytes(myValue)
+                        xData = Latin1.GetBytes(myValue)
                     Case myID.Equals("COMM")
                         ' The language is written as raw ASCII and the reader takes exactly 3
                         ' bytes, so it must be 3 characters. The 0, 0 pair ends the description,
@@ -266,7 +266,7 @@ Public Class clsV3Frame
                     Case myID.Equals("WXXX")
                         xData = VerbindeByteArrays(New Byte()() {New Byte() {1}, _
                             GibUnicodeBytesMitBOM(myDescription), _
-                            New Byte() {0, 0}, System.Text.Encoding.GetEncoding(28591).GetBytes(myValue)})
+                            New Byte() {0, 0}, Latin1.GetBytes(myValue)})
                     Case Else
 
                 End Select
